@@ -227,7 +227,7 @@ Public Class Dokumenttyp
             ' After a successful write, the fields are overwritten through LoadData. If that data
             ' set fails validation, the fields keep the values that were just written.
             Dim ds As New DataSet
-            DataAccess.Dokumentart.GetDokumentart(ds, _dokumentTypNr)
+            DataAccess.Dokumenttyp.GetDokumenttyp(ds, _dokumentTypNr)
             LoadData(ds)
 
         Catch ex As System.Exception
