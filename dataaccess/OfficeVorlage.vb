@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Office templates in the table office_vorlage. The columns stand in the order of the values of
-''' Add.
+''' Add and Update.
 ''' </summary>
 Public Class OfficeVorlage
 
@@ -27,6 +27,23 @@ Public Class OfficeVorlage
             vorlageName, prefixDokumentName, isIdvVorlage, idvId, officeVorlage, isAbsenderErsteller, isIdvNativ, _
             isDokumentGeschuetzt, isKopfzeileGenerieren, klassifizierung, barcodeTop, barcodeLeft, barcodeWidth, barcodeHeight, _
             barcodeHorizontal, mandantNr, isAktiv, erstelltAm, mutiertAm, mutiererMitarbeiterNr, anwendungsNr, ownerMitarbeiterNr)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Writes the template; returns 0, or 1 when no row has the number.
+    ''' </summary>
+    Public Shared Function Update(ByVal officeVorlageNr As Integer, ByVal bezeichnung As String, ByVal beschreibung As String, _
+        ByVal vorlageId As Integer, ByVal vorlageName As String, ByVal prefixDokumentName As String, ByVal isIdvVorlage As Boolean, _
+        ByVal idvId As String, ByVal officeVorlage As String, ByVal isAbsenderErsteller As Boolean, ByVal isIdvNativ As Boolean, _
+        ByVal isDokumentGeschuetzt As Boolean, ByVal isKopfzeileGenerieren As Boolean, ByVal klassifizierung As Integer, _
+        ByVal barcodeTop As Integer, ByVal barcodeLeft As Integer, ByVal barcodeWidth As Integer, ByVal barcodeHeight As Integer, _
+        ByVal barcodeHorizontal As Integer, ByVal mandantNr As Integer, ByVal isAktiv As Boolean, ByVal erstelltAm As Date, _
+        ByVal mutiertAm As Date, ByVal mutiererMitarbeiterNr As Integer, ByVal anwendungsNr As Integer, ByVal ownerMitarbeiterNr As Integer) As Integer
+        If Db.Update("office_vorlage", "offfice_vorlagenr", officeVorlageNr, Spalten, bezeichnung, beschreibung, vorlageId, _
+            vorlageName, prefixDokumentName, isIdvVorlage, idvId, officeVorlage, isAbsenderErsteller, isIdvNativ, _
+            isDokumentGeschuetzt, isKopfzeileGenerieren, klassifizierung, barcodeTop, barcodeLeft, barcodeWidth, barcodeHeight, _
+            barcodeHorizontal, mandantNr, isAktiv, erstelltAm, mutiertAm, mutiererMitarbeiterNr, anwendungsNr, ownerMitarbeiterNr) = 0 Then Return 1
         Return 0
     End Function
 

@@ -240,7 +240,8 @@ Public Class Dokumenttyp
 
     Public Function Delete(ByVal mutierer As Int32)
         Try
-
+            _isAktiv = False
+            Save(mutierer)
         Catch ex As System.Exception
             TraceHelper.Msg("EDOKALib.BF.Dokumenttyp.Delete", ex.Message & " " & ex.StackTrace, Diagnostics.TraceLevel.Error)
             Throw (ex)

@@ -219,8 +219,8 @@ Public Class Mitarbeiter
             Case DataRowState.Added
               ' A new row that is inactive is not stored at all.
               If CToBool(r.Item("aktiv")) Then
-                ' The employee number comes from the row itself, not from _mitarbeiterNr.
-                MitarbeiterFunktionsgruppe.Insert(CToInt32(r.Item("mitarbeiternr")), CToInt32(r.Item("funktionsgruppenr")), mutiererMitarbeiterNr)
+                ' Like the team rows above, new memberships take this object's number.
+                MitarbeiterFunktionsgruppe.Insert(_mitarbeiterNr, CToInt32(r.Item("funktionsgruppenr")), mutiererMitarbeiterNr)
               End If
             Case DataRowState.Modified
               ' Existing memberships are only switched on or off; this loop never deletes one.

@@ -26,7 +26,7 @@ End Class
 #Region "OfficeVorlage"
 ''' <summary>
 ''' Business object for one Office template. Values come from the first row returned by GetByNr and
-''' are written back through Add.
+''' are written back through Add or Update.
 ''' </summary>
 Public Class OfficeVorlage
 
@@ -125,8 +125,8 @@ Public Class OfficeVorlage
     End Sub
 
     ''' <summary>
-    ''' Adds a new row when the template number is 0. A result of 0 from the data layer is taken as
-    ''' success, and only then is the returned number adopted. The object is then reloaded from
+    ''' Adds a new row when the template number is 0, otherwise updates it. A result of 0 from the
+    ''' data layer is taken as success, and only then is the returned number adopted. The object is then reloaded from
     ''' storage, so the fields hold the stored values rather than the in-memory ones.
     ''' </summary>
     Public Function Save(ByVal mutierer As Integer)
@@ -142,6 +142,7 @@ Public Class OfficeVorlage
                 End If
 
             Else
+                res = EDOKALib.DataAccess.OfficeVorlage.Update(_officeVorlageNr, _bezeichnung, _beschreibung, _vorlageId, _vorlageName, _prefixDokumentName, _isIdvVorlage, _idvId, _officeVorlage, _isAbsenderErsteller, _isIdvNativ, _isDokumentGeschuetzt, _isKopfzeileGenerieren, CInt(_klassifizierung), _barcode.Top, _barcode.Left, _barcode.Width, _barcode.Height, _barcode.IsHorizontal, _mandantNr, _isAktiv, _erstelltAm, _mutiertAm, _mutiererMitarbeiterNr, _anwendung.AnwendungsNr, _ownerMitarbeiterNr)
             End If
             ' Any non-zero result raises DokumentartException with the save error text. Callers
             ' must catch that type here, not OfficeVorlageException.
