@@ -10,7 +10,7 @@ Public Class OfficeVorlage
         "mandantnr", "aktiv", "erstellt_am", "mutiert_am", "mutierer", "anwendungnr", "owner"}
 
     Public Shared Sub GetByNr(ByRef ds As DataSet, ByVal officeVorlageNr As Integer)
-        Db.Fill(ds, "SELECT * FROM office_vorlage WHERE offfice_vorlagenr = @p0", officeVorlageNr)
+        Db.Fill(ds, "SELECT * FROM office_vorlage WHERE office_vorlagenr = @p0", officeVorlageNr)
     End Sub
 
     ''' <summary>
@@ -23,7 +23,7 @@ Public Class OfficeVorlage
         ByVal barcodeTop As Integer, ByVal barcodeLeft As Integer, ByVal barcodeWidth As Integer, ByVal barcodeHeight As Integer, _
         ByVal barcodeHorizontal As Integer, ByVal mandantNr As Integer, ByVal isAktiv As Boolean, ByVal erstelltAm As Date, _
         ByVal mutiertAm As Date, ByVal mutiererMitarbeiterNr As Integer, ByVal anwendungsNr As Integer, ByVal ownerMitarbeiterNr As Integer) As Integer
-        officeVorlageNr = Db.Insert("office_vorlage", "offfice_vorlagenr", Spalten, bezeichnung, beschreibung, vorlageId, _
+        officeVorlageNr = Db.Insert("office_vorlage", "office_vorlagenr", Spalten, bezeichnung, beschreibung, vorlageId, _
             vorlageName, prefixDokumentName, isIdvVorlage, idvId, officeVorlage, isAbsenderErsteller, isIdvNativ, _
             isDokumentGeschuetzt, isKopfzeileGenerieren, klassifizierung, barcodeTop, barcodeLeft, barcodeWidth, barcodeHeight, _
             barcodeHorizontal, mandantNr, isAktiv, erstelltAm, mutiertAm, mutiererMitarbeiterNr, anwendungsNr, ownerMitarbeiterNr)
@@ -40,7 +40,7 @@ Public Class OfficeVorlage
         ByVal barcodeTop As Integer, ByVal barcodeLeft As Integer, ByVal barcodeWidth As Integer, ByVal barcodeHeight As Integer, _
         ByVal barcodeHorizontal As Integer, ByVal mandantNr As Integer, ByVal isAktiv As Boolean, ByVal erstelltAm As Date, _
         ByVal mutiertAm As Date, ByVal mutiererMitarbeiterNr As Integer, ByVal anwendungsNr As Integer, ByVal ownerMitarbeiterNr As Integer) As Integer
-        If Db.Update("office_vorlage", "offfice_vorlagenr", officeVorlageNr, Spalten, bezeichnung, beschreibung, vorlageId, _
+        If Db.Update("office_vorlage", "office_vorlagenr", officeVorlageNr, Spalten, bezeichnung, beschreibung, vorlageId, _
             vorlageName, prefixDokumentName, isIdvVorlage, idvId, officeVorlage, isAbsenderErsteller, isIdvNativ, _
             isDokumentGeschuetzt, isKopfzeileGenerieren, klassifizierung, barcodeTop, barcodeLeft, barcodeWidth, barcodeHeight, _
             barcodeHorizontal, mandantNr, isAktiv, erstelltAm, mutiertAm, mutiererMitarbeiterNr, anwendungsNr, ownerMitarbeiterNr) = 0 Then Return 1

@@ -1,5 +1,5 @@
 -- Schema of the document-management library on PostgreSQL. The column names are those that the
--- business layer reads (offfice_vorlagenr and edokamesasge spelled as read).
+-- business layer reads (edokamesasge spelled as read).
 
 CREATE TABLE klassifizierung (
     klassenid serial PRIMARY KEY,
@@ -134,7 +134,7 @@ CREATE TABLE spalten (
 );
 
 CREATE TABLE office_vorlage (
-    offfice_vorlagenr serial PRIMARY KEY,
+    office_vorlagenr serial PRIMARY KEY,
     bezeichnung text,
     beschreibung text,
     vorlageid integer,

@@ -62,14 +62,14 @@ Public Class Meldungstext
                 With ds.Tables(0)
 
                     _meldungsTextNr = Convert.ToInt32(.Rows(0)("meldungstextnr"))
-                    _spracheNr = Convert.ToInt32(.Rows(0)("Sprache"))
-                    _inhalt = .Rows(0)("inhalt")
-                    _beschreibungs = .Rows(0)("beschreibung")
-                    _isAktiv = Convert.ToBoolean(.Rows(0)("aktiv"))
-                    _erstelltAm = Convert.ToDateTime(.Rows(0)("erstellt_am"))
-                    _mutiertAm = Convert.ToDateTime(.Rows(0)("mutiert_am"))
-                    _mutiertMitarbeiterNr = Convert.ToInt32(.Rows(0)("mutierer"))
-                    _mandantNr = Convert.ToInt32(.Rows(0)("mandantnr"))
+                    _spracheNr = CToInt32(.Rows(0)("Sprache"))
+                    _inhalt = CToString(.Rows(0)("inhalt"))
+                    _beschreibungs = CToString(.Rows(0)("beschreibung"))
+                    _isAktiv = CToBool(.Rows(0)("aktiv"))
+                    _erstelltAm = CToDateTime(.Rows(0)("erstellt_am"))
+                    _mutiertAm = CToDateTime(.Rows(0)("mutiert_am"))
+                    _mutiertMitarbeiterNr = CToInt32(.Rows(0)("mutierer"))
+                    _mandantNr = CToInt32(.Rows(0)("mandantnr"))
 
                 End With
 

@@ -126,37 +126,14 @@ Public Class Mitarbeiter
     End Try
   End Function
   ''' <summary>
-  ''' Writes the employee row first. Then it checks the team and function-group counts against the
-  ''' classification, saves team and function-group changes, and reloads the employee.
+  ''' Checks the team and function-group counts against the classification first. Then it writes
+  ''' the employee row, saves team and function-group changes, and reloads the employee.
   ''' </summary>
   Public Function Save(ByVal dsMaTeams As DataSet, ByVal dsMaFunktionsGruppen As DataSet, ByVal mutiererMitarbeiterNr As Integer)
     Try
-      If _mitarbeiterNr <= 0 Then
-        ' The number from Insert replaces 0 here. The team rows and the reload below rely on it.
-        _mitarbeiterNr = _
-        DataAccess.Mitarbeiter.Insert(_vorname, _nachname,
-        _kurzZeichen, _anrede, _tgNummer,
-        _email, _fax, _telefon, _unterschriftText,
-        _spracheNr, _fuerMandantNr, _showTipp, _partnerNr,
-        _mandantNr, _isAktiv, _isMailEmpfang, _isEdokaMessage,
-        _funktion, _isMailDirektVersenden, _rang,
-        _isMailDokumentRueckgang, _klassifizierungNr,
-        _isEdokaMail, _isJournalisierung, _isGebMeldung, _mail1, mutiererMitarbeiterNr)
-      Else
-        DataAccess.Mitarbeiter.Update(_mitarbeiterNr, _vorname, _nachname,
-        _kurzZeichen, _anrede, _tgNummer,
-        _email, _fax, _telefon, _unterschriftText,
-        _spracheNr, _fuerMandantNr, _showTipp, _partnerNr,
-        _mandantNr, _isAktiv, _isMailEmpfang, _isEdokaMessage,
-        _funktion, _isMailDirektVersenden, _rang,
-        _isMailDokumentRueckgang, _klassifizierungNr,
-        _isEdokaMail, _isJournalisierung, _isGebMeldung, _mail1, mutiererMitarbeiterNr)
-      End If
-
       'Ist Team pflicht?
       Dim klass As Klassifizierung
-      ' The checks run after the employee row has been written. An exception here keeps that
-      ' write, but skips the team and function-group saves and the reload.
+      ' The checks run before the employee row is written, so an exception here stores nothing.
       klass = New Klassifizierung(_klassifizierungNr)
       If klass.IsTeamZwingend Then
         ' Counts only active rows that are not deleted, as they will stand after the save.
@@ -182,6 +159,28 @@ Public Class Mitarbeiter
           'Es dürfen keine Funktionsgruppen zugewiesen werden
           Throw New EDOKALib.BusinessFacade.MitarbeiterException(String.Format(Meldungstext.GetInhaltById(318), klass.Bezeichnung))
         End If
+      End If
+
+      If _mitarbeiterNr <= 0 Then
+        ' The number from Insert replaces 0 here. The team rows and the reload below rely on it.
+        _mitarbeiterNr = _
+        DataAccess.Mitarbeiter.Insert(_vorname, _nachname,
+        _kurzZeichen, _anrede, _tgNummer,
+        _email, _fax, _telefon, _unterschriftText,
+        _spracheNr, _fuerMandantNr, _showTipp, _partnerNr,
+        _mandantNr, _isAktiv, _isMailEmpfang, _isEdokaMessage,
+        _funktion, _isMailDirektVersenden, _rang,
+        _isMailDokumentRueckgang, _klassifizierungNr,
+        _isEdokaMail, _isJournalisierung, _isGebMeldung, _mail1, mutiererMitarbeiterNr)
+      Else
+        DataAccess.Mitarbeiter.Update(_mitarbeiterNr, _vorname, _nachname,
+        _kurzZeichen, _anrede, _tgNummer,
+        _email, _fax, _telefon, _unterschriftText,
+        _spracheNr, _fuerMandantNr, _showTipp, _partnerNr,
+        _mandantNr, _isAktiv, _isMailEmpfang, _isEdokaMessage,
+        _funktion, _isMailDirektVersenden, _rang,
+        _isMailDokumentRueckgang, _klassifizierungNr,
+        _isEdokaMail, _isJournalisierung, _isGebMeldung, _mail1, mutiererMitarbeiterNr)
       End If
 
       'TeamMitarbeiter speichern
@@ -293,8 +292,8 @@ Public Class Mitarbeiter
   End Sub
 
   ''' <summary>
-  ''' Returns 0 for Nothing. VB And and Or evaluate both sides, so aktiv is read on every row, and
-  ''' reading a column of a deleted row throws. Convert.ToBoolean throws on DBNull. Example: an
+  ''' Returns 0 for Nothing. The row state is tested first, so aktiv is not read on a deleted row.
+  ''' Convert.ToBoolean throws on DBNull. Example: an
   ''' active Added row plus an inactive Unchanged row gives 1.
   ''' </summary>
   Private Function GetRowCountAfterSave(ByVal ds2Validate As DataSet) As Integer
@@ -304,10 +303,10 @@ Public Class Mitarbeiter
       End If
       Dim rowCount As Integer = 0
       For Each r As DataRow In ds2Validate.Tables(0).Rows
-        If Convert.ToBoolean(r.Item("aktiv")) And _
-        (r.RowState = DataRowState.Added Or _
+        If (r.RowState = DataRowState.Added Or _
         r.RowState = DataRowState.Modified Or _
-        r.RowState = DataRowState.Unchanged) Then
+        r.RowState = DataRowState.Unchanged) AndAlso _
+        Convert.ToBoolean(r.Item("aktiv")) Then
           rowCount += 1
         End If
       Next

@@ -87,7 +87,7 @@ Public Class OfficeVorlage
                 Exit Sub
             End If
 
-            _officeVorlageNr = EDOKALib.Common.Tools.CToInt32(ds.Tables(0).Rows(0)("offfice_vorlagenr"))
+            _officeVorlageNr = EDOKALib.Common.Tools.CToInt32(ds.Tables(0).Rows(0)("office_vorlagenr"))
             _bezeichnung = NullHandler.CToString(ds.Tables(0).Rows(0)("bezeichnung"))
             _beschreibung = NullHandler.CToString(ds.Tables(0).Rows(0)("beschreibung"))
             _vorlageId = NullHandler.CToInt32(ds.Tables(0).Rows(0)("vorlageid"))

@@ -87,12 +87,17 @@ Public Class MitarbeiterTests
         dsTeams.Tables(0).Rows(0)("anteil") = 60
         ma.Save(dsTeams, dsGruppen, 1)
         Assert.Equal(60, New TeamMitarbeiter(Nummern(dsTeams, "teammitarbeiternr")(0)).Anteil)
+
+        ' A team row that the user deleted no longer counts.
+        dsTeams.Tables(0).Rows(0).Delete()
+        Assert.Throws(Of MitarbeiterException)(Sub() ma.Save(dsTeams, dsGruppen, 1))
     End Sub
 
     <Fact>
     Public Sub RequiredTeamOrFunctionGroupMissingRaisesItsText()
         Dim ma As New Mitarbeiter
         ma.Nachname = "Pflicht"
+        ma.TGNummer = "TG-PFLICHT"
         ma.KlassifizierungNr = NeueKlassifizierung("Pflicht", True, True)
 
         ' An inactive team row does not count.
@@ -101,6 +106,8 @@ Public Class MitarbeiterTests
 
         ex = Assert.Throws(Of MitarbeiterException)(Sub() ma.Save(Teams(NeuesTeam("Aktiv"), True), Nothing, 1))
         Assert.Equal("Der Klassifizierung Pflicht muss mindestens eine Funktionsgruppe zugewiesen sein.", ex.Message)
+        ' Neither failed save stored the employee.
+        Assert.Equal(0, New Mitarbeiter("TG-PFLICHT").MitarbeiterNr)
     End Sub
 
     <Fact>

@@ -36,7 +36,7 @@ Public Class OfficeVorlageTests
     <Fact>
     Public Sub FailedUpdateRaisesDokumentartException()
         Dim v = Gespeichert()
-        Run("DELETE FROM office_vorlage WHERE offfice_vorlagenr = @p0", v.OfficeVorlageNr)
+        Run("DELETE FROM office_vorlage WHERE office_vorlagenr = @p0", v.OfficeVorlageNr)
 
         Dim ex = Assert.Throws(Of DokumentartException)(Sub() v.Save(1))
         Assert.Equal("Fehler beim Speichern.", ex.Message)

@@ -18,6 +18,10 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ReadsMessageTextByNumber()
         Assert.Equal("Fehler beim Speichern.", Meldungstext.GetInhaltById(40000))
+
+        ' A text whose other columns are empty is still read.
+        Run("INSERT INTO meldungstext (meldungstextnr, inhalt) VALUES (90002, 'Nur Inhalt')")
+        Assert.Equal("Nur Inhalt", Meldungstext.GetInhaltById(90002))
     End Sub
 
     <Fact>
