@@ -293,8 +293,8 @@ Public Class Mitarbeiter
 
   ''' <summary>
   ''' Returns 0 for Nothing. The row state is tested first, so aktiv is not read on a deleted row.
-  ''' Convert.ToBoolean throws on DBNull. Example: an
-  ''' active Added row plus an inactive Unchanged row gives 1.
+  ''' Convert.ToBoolean throws on DBNull. Example: an active Added row plus an inactive Unchanged
+  ''' row gives 1.
   ''' </summary>
   Private Function GetRowCountAfterSave(ByVal ds2Validate As DataSet) As Integer
     Try

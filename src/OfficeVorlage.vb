@@ -126,8 +126,9 @@ Public Class OfficeVorlage
 
     ''' <summary>
     ''' Adds a new row when the template number is 0, otherwise updates it. A result of 0 from the
-    ''' data layer is taken as success, and only then is the returned number adopted. The object is then reloaded from
-    ''' storage, so the fields hold the stored values rather than the in-memory ones.
+    ''' data layer is taken as success, and only then is the returned number adopted. The object is
+    ''' then reloaded from storage, so the fields hold the stored values rather than the in-memory
+    ''' ones.
     ''' </summary>
     Public Function Save(ByVal mutierer As Integer)
         Dim res As Integer
