@@ -2,7 +2,7 @@ Option Explicit On
 Imports EDOKALib.Common
 Imports System.Windows.Forms
 Imports System.Exception
-Imports System.ComponentModel.MarshalByRefObject
+Imports System.MarshalByRefObject
 Imports System.Security.Principal
 Imports QUAVARELLib.Errorhandling
 Imports System.Runtime.InteropServices

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Exception
-Imports System.ComponentModel.MarshalByRefObject
+Imports System.MarshalByRefObject
 Imports System.Security.Principal
 Imports QUAVARELLib.Errorhandling
 Imports EDOKALib.common
