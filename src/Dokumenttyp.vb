@@ -221,9 +221,9 @@ Public Class Dokumenttyp
                     _isKundenDokument, _isSb, _isSbImport, _isSbEditUser, _isSbNur, _isBezeichnungMut, _isFarbigArchiviert)
             End If
             ' Any non-zero result from Add or Update counts as failure. It is raised as a
-            ' DokumentartException carrying the message text 40000. The method then stops before
-            ' the reload, and the object keeps the unsaved values.
-            If intResult <> 0 Then Throw (New DokumentartException(Meldungstext.GetInhaltById(40000)))
+            ' DokumentartException carrying the message text FehlerBeimSpeichern. The method then
+            ' stops before the reload, and the object keeps the unsaved values.
+            If intResult <> 0 Then Throw (New DokumentartException(Meldungstext.GetInhaltById(DokumentartException.DokumentartError.FehlerBeimSpeichern)))
             ' After a successful write, the fields are overwritten through LoadData. If that data
             ' set fails validation, the fields keep the values that were just written.
             Dim ds As New DataSet
